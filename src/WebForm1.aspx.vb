@@ -1,0 +1,158 @@
+Imports System.IO
+Imports OWC11
+
+Public Class WebForm1
+    Inherits System.Web.UI.Page
+
+    ''' <summary>
+    ''' A new chart space is created with each page object, so one is created on every request.
+    ''' </summary>
+    Dim Chartspace1 As ChartSpace = New ChartSpaceClass()
+
+#Region " Web Form Designer Generated Code "
+
+    'This call is required by the Web Form Designer.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+
+    End Sub
+
+    Private Sub Page_Init(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Init
+        'CODEGEN: This method call is required by the Web Form Designer
+        'Do not modify it using the code editor.
+        InitializeComponent()
+    End Sub
+
+#End Region
+
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        GenerateGraphUsingLinearArrays()
+    End Sub
+
+    Private Sub GenerateGraphUsingLinearArrays()
+        Dim Cat(), SubCat(), Y(), Y2(), YLabel(), Y2Label(), Category() As Object
+        With Chartspace1
+            Y = New Object(9) {1, 2, 3, 4, 5, 6, 7, 8, 9, 10}
+            Y2 = New Object(9) {1, 2, 3, 4, 5, 6, 7, 8, 9, 10}
+            ' YLabel is Y shifted up by one, so the second series always runs one unit above the
+            ' first.
+            YLabel = New Object(9) {2, 3, 4, 5, 6, 7, 8, 9, 10, 11}
+
+            Cat = New Object(9) {1, 2, 3, 4, 5, 6, 7, 8, 9, 10}
+            SubCat = New Object(9) {1, 2, 3, 4, 5, 6, 7, 8, 9, 10}
+            Category = New Object(9) {1, 2, 3, 4, 5, 6, 7, 8, 9, 10}
+            Y2Label = New Object(9) {1, 2, 3, 4, 5, 6, 7, 8, 9, 10}
+            ' The page calls this again when the list changes, so Clear is needed to make
+            ' Charts(0) the chart just added rather than one from the earlier call.
+            .Clear()
+            Dim chChartSpace As Object = .Charts.Add()
+            ' Two series are always added, but the bubble and stock branches fill only the first.
+            Dim chSeriesCollection As Object = .Charts(0).SeriesCollection.Add
+            Dim chSeriesCollection2 As Object = .Charts(0).SeriesCollection.Add
+
+            ' The chart type is set only when the list value is zero or more; a negative value
+            ' keeps the default type, and a non-numeric value makes CDbl throw.
+            If CDbl(cboCharts.SelectedItem.Value) >= 0 Then
+                .Charts(0).Type = CInt(cboCharts.SelectedItem.Value)
+            End If
+
+            ' The first five letters of the item text decide which data dimensions are filled, so
+            ' list text must start with one of these prefixes; any other text, or text under five
+            ' letters, uses Case Else.
+            Select Case Left(CStr(cboCharts.SelectedItem.Text.ToString), 5)
+                Case "Scatt"
+                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y")
+                    chSeriesCollection2.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y2")
+                    ' Both series share Y as their X values, so point 3 of the second series sits
+                    ' at (3, 4), taken from Y(2) and YLabel(2).
+                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimXValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y)
+                    chSeriesCollection2.SetData(ChartDimensionsEnum.chDimXValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y)
+
+                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimYValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y2)
+                    chSeriesCollection2.SetData(ChartDimensionsEnum.chDimYValues, ChartSpecialDataSourcesEnum.chDataLiteral, YLabel)
+
+                Case "Polar"
+                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y")
+                    chSeriesCollection2.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y2")
+
+                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimThetaValues, ChartSpecialDataSourcesEnum.chDataLiteral, Cat)
+                    chSeriesCollection2.SetData(ChartDimensionsEnum.chDimThetaValues, ChartSpecialDataSourcesEnum.chDataLiteral, Cat)
+
+                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimRValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y2)
+                    chSeriesCollection2.SetData(ChartDimensionsEnum.chDimRValues, ChartSpecialDataSourcesEnum.chDataLiteral, YLabel)
+
+                Case "Bubbl"
+                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimXValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y)
+                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimYValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y2) 'y values
+                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimBubbleValues, ChartSpecialDataSourcesEnum.chDataLiteral, YLabel)
+                Case "Stock"
+                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimCategories, ChartSpecialDataSourcesEnum.chDataLiteral, SubCat)
+
+                    ' Only the exact text StockOHLC adds open values; other stock items get high,
+                    ' low and close only.
+                    If cboCharts.SelectedItem.Text.ToString = "StockOHLC" Then
+                        chSeriesCollection.SetData(ChartDimensionsEnum.chDimOpenValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y2)
+                    End If
+
+                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimHighValues, ChartSpecialDataSourcesEnum.chDataLiteral, YLabel)
+                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimLowValues, ChartSpecialDataSourcesEnum.chDataLiteral, Category)
+                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimCloseValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y2Label)
+                Case "Combo"
+                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y")
+                    chSeriesCollection2.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y2")
+                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimCategories, ChartSpecialDataSourcesEnum.chDataLiteral, SubCat)
+                    chSeriesCollection2.SetData(ChartDimensionsEnum.chDimCategories, ChartSpecialDataSourcesEnum.chDataLiteral, SubCat)
+                    ' Each series gets its own type here, so the combo draws bars and a line
+                    ' whatever chart type was set above.
+                    chSeriesCollection.Type = .Constants.chChartTypeBar3D
+                    chSeriesCollection2.Type = .Constants.chChartTypeLine3D
+                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y2)
+                    chSeriesCollection2.SetData(ChartDimensionsEnum.chDimValues, ChartSpecialDataSourcesEnum.chDataLiteral, YLabel)
+                Case Else
+                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y")
+                    chSeriesCollection2.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y2")
+                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimCategories, ChartSpecialDataSourcesEnum.chDataLiteral, SubCat)
+                    chSeriesCollection2.SetData(ChartDimensionsEnum.chDimCategories, ChartSpecialDataSourcesEnum.chDataLiteral, SubCat)
+                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y2)
+                    chSeriesCollection2.SetData(ChartDimensionsEnum.chDimValues, ChartSpecialDataSourcesEnum.chDataLiteral, YLabel)
+            End Select
+
+            .Charts(0).HasLegend = True
+            .Charts(0).Legend.Position = ChartLegendPositionEnum.chLegendPositionBottom
+
+            .HasChartSpaceTitle = True
+            .ChartSpaceTitle.Caption = "ChartSpace Title"
+
+            .ChartSpaceTitle.Font.Bold = True
+            .ChartSpaceTitle.Font.Underline = UnderlineStyleEnum.owcUnderlineStyleSingle
+            ' The trendline is added to the first series only.
+            .Charts(0).SeriesCollection(0).Trendlines.Add()
+
+            Dim fileName As String
+            ' Every request writes the same file name in the page folder, so each drawing replaces
+            ' the last image.
+            fileName = Server.MapPath(".") & "\Sample.gif"
+            ' The image is 800 by 400 pixels.
+            Chartspace1.ExportPicture(fileName, "gif", 800, 400)
+            Image1.ImageUrl = fileName
+        End With
+
+    End Sub
+
+    Private Sub DeleteFiles(ByVal strPath As String)
+
+        Dim myDir As DirectoryInfo = New DirectoryInfo(strPath)
+
+        Dim myFiles() As FileInfo
+        myFiles = myDir.GetFiles("*Sample.gif")
+
+        Dim myFile As FileInfo
+        For Each myFile In myFiles
+            myFile.Delete()
+
+        Next
+    End Sub
+
+    Private Sub cboCharts_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboCharts.SelectedIndexChanged
+        GenerateGraphUsingLinearArrays()
+    End Sub
+End Class
