@@ -1,0 +1,1 @@
+<%@ Application Inherits="WebGraphApp_OWC11_Sample.Global" %>
