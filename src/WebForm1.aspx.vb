@@ -131,9 +131,10 @@ Public Class WebForm1
             ' Every request writes the same file name in the page folder, so each drawing replaces
             ' the last image.
             fileName = Server.MapPath(".") & "\Sample.gif"
+            DeleteFiles(Server.MapPath("."))
             ' The image is 800 by 400 pixels.
             Chartspace1.ExportPicture(fileName, "gif", 800, 400)
-            Image1.ImageUrl = fileName
+            Image1.ImageUrl = "Sample.gif"
         End With
 
     End Sub
