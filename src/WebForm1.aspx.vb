@@ -128,13 +128,13 @@ Public Class WebForm1
             .Charts(0).SeriesCollection(0).Trendlines.Add()
 
             Dim fileName As String
-            ' Every request writes the same file name in the page folder, so each drawing replaces
-            ' the last image.
-            fileName = Server.MapPath(".") & "\Sample.gif"
+            ' Each session writes a file name of its own in the page folder, so each drawing replaces
+            ' that session's last image and no other visitor's.
+            fileName = Server.MapPath(".") & "\" & Session.SessionID & "Sample.gif"
             DeleteFiles(Server.MapPath("."))
             ' The image is 800 by 400 pixels.
             Chartspace1.ExportPicture(fileName, "gif", 800, 400)
-            Image1.ImageUrl = "Sample.gif"
+            Image1.ImageUrl = Session.SessionID & "Sample.gif"
         End With
 
     End Sub
@@ -144,7 +144,7 @@ Public Class WebForm1
         Dim myDir As DirectoryInfo = New DirectoryInfo(strPath)
 
         Dim myFiles() As FileInfo
-        myFiles = myDir.GetFiles("*Sample.gif")
+        myFiles = myDir.GetFiles(Session.SessionID & "Sample.gif")
 
         Dim myFile As FileInfo
         For Each myFile In myFiles

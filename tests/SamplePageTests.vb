@@ -12,6 +12,11 @@ Public Class SamplePageTests
         Return Regex.Match(html, "id=""" & name & """ value=""([^""]*)""").Groups(1).Value
     End Function
 
+    ''' <summary>The picture's address in the page: a file name of the session's own, beside the page.</summary>
+    Private Shared Function PictureAddress(html As String) As String
+        Return Regex.Match(html, "<img id=""Image1"" src=""(\w+Sample\.gif)""").Groups(1).Value
+    End Function
+
     <Fact>
     Public Async Function OpeningThePageShowsTheListAndAnEightHundredByFourHundredChart() As Task
         Dim response = Await Page.Client.GetAsync("Sample.aspx")
@@ -19,8 +24,8 @@ Public Class SamplePageTests
         Dim html = Await response.Content.ReadAsStringAsync()
         Assert.Contains("<select name=""cboCharts""", html)
         Assert.Equal(ItemValues, Regex.Matches(html, "<option[^>]* value=""([^""]*)""").Select(Function(m) m.Groups(1).Value))
-        Assert.Contains("<img id=""Image1"" src=""Sample.gif""", html)
-        Dim picture = Await Page.Client.GetByteArrayAsync("Sample.gif")
+        Assert.NotEqual("", PictureAddress(html))
+        Dim picture = Await Page.Client.GetByteArrayAsync(PictureAddress(html))
         Assert.Equal("GIF", Text.Encoding.ASCII.GetString(picture, 0, 3))
         Assert.Equal(800, BitConverter.ToUInt16(picture, 6))
         Assert.Equal(400, BitConverter.ToUInt16(picture, 8))
@@ -39,8 +44,14 @@ Public Class SamplePageTests
             Assert.Equal(HttpStatusCode.OK, response.StatusCode)
             html = Await response.Content.ReadAsStringAsync()
             Assert.Contains("selected=""selected"" value=""" & value & """", html)
-            pictures.Add(Convert.ToBase64String(Await Page.Client.GetByteArrayAsync("Sample.gif")))
+            pictures.Add(Convert.ToBase64String(Await Page.Client.GetByteArrayAsync(PictureAddress(html))))
         Next
         Assert.Equal(ItemValues.Length, pictures.Count)
+        ' Another visitor opening the page meanwhile draws a picture of its own and leaves this one as it was.
+        Dim mine = Await Page.Client.GetByteArrayAsync(PictureAddress(html))
+        Using other As New HttpClient With {.BaseAddress = Page.Client.BaseAddress}
+            Assert.NotEqual(PictureAddress(html), PictureAddress(Await other.GetStringAsync("Sample.aspx")))
+        End Using
+        Assert.Equal(mine, Await Page.Client.GetByteArrayAsync(PictureAddress(html)))
     End Function
 End Class
