@@ -58,7 +58,7 @@ Public Class WebForm1
             ' The first five letters of the item text decide which data dimensions are filled, so
             ' list text must start with one of these prefixes; any other text, or text under five
             ' letters, uses Case Else.
-            Select Case Left(CStr(cboCharts.SelectedItem.Text.ToString), 5)
+            Select Case Left(cboCharts.SelectedItem.Text, 5)
                 Case "Scatt"
                     chSeriesCollection.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y")
                     chSeriesCollection2.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y2")
@@ -89,7 +89,7 @@ Public Class WebForm1
 
                     ' Only the exact text StockOHLC adds open values; other stock items get high,
                     ' low and close only.
-                    If cboCharts.SelectedItem.Text.ToString = "StockOHLC" Then
+                    If cboCharts.SelectedItem.Text = "StockOHLC" Then
                         chSeriesCollection.SetData(ChartDimensionsEnum.chDimOpenValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y2)
                     End If
 
