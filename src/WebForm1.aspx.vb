@@ -44,7 +44,7 @@ Public Class WebForm1
             ' The page calls this again when the list changes, so Clear is needed to make
             ' Charts(0) the chart just added rather than one from the earlier call.
             .Clear()
-            Dim chChartSpace As Object = .Charts.Add()
+            .Charts.Add()
             ' Two series are always added, but the bubble and stock branches fill only the first.
             Dim chSeriesCollection As Object = .Charts(0).SeriesCollection.Add
             Dim chSeriesCollection2 As Object = .Charts(0).SeriesCollection.Add
