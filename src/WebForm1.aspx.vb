@@ -46,8 +46,8 @@ Public Class WebForm1
             .Clear()
             .Charts.Add()
             ' Two series are always added, but the bubble and stock branches fill only the first.
-            Dim chSeriesCollection As Object = .Charts(0).SeriesCollection.Add
-            Dim chSeriesCollection2 As Object = .Charts(0).SeriesCollection.Add
+            Dim chSeries As Object = .Charts(0).SeriesCollection.Add
+            Dim chSeries2 As Object = .Charts(0).SeriesCollection.Add
 
             ' The chart type is set only when the list value is zero or more; a negative value
             ' keeps the default type, and a non-numeric value makes CDbl throw.
@@ -60,60 +60,60 @@ Public Class WebForm1
             ' letters, uses Case Else.
             Select Case Left(cboCharts.SelectedItem.Text, 5)
                 Case "Scatt"
-                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y")
-                    chSeriesCollection2.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y2")
+                    chSeries.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y")
+                    chSeries2.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y2")
                     ' Both series share Y as their X values, so point 3 of the second series sits
                     ' at (3, 4), taken from Y(2) and YLabel(2).
-                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimXValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y)
-                    chSeriesCollection2.SetData(ChartDimensionsEnum.chDimXValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y)
+                    chSeries.SetData(ChartDimensionsEnum.chDimXValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y)
+                    chSeries2.SetData(ChartDimensionsEnum.chDimXValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y)
 
-                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimYValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y2)
-                    chSeriesCollection2.SetData(ChartDimensionsEnum.chDimYValues, ChartSpecialDataSourcesEnum.chDataLiteral, YLabel)
+                    chSeries.SetData(ChartDimensionsEnum.chDimYValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y2)
+                    chSeries2.SetData(ChartDimensionsEnum.chDimYValues, ChartSpecialDataSourcesEnum.chDataLiteral, YLabel)
 
                 Case "Polar"
-                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y")
-                    chSeriesCollection2.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y2")
+                    chSeries.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y")
+                    chSeries2.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y2")
 
-                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimThetaValues, ChartSpecialDataSourcesEnum.chDataLiteral, Cat)
-                    chSeriesCollection2.SetData(ChartDimensionsEnum.chDimThetaValues, ChartSpecialDataSourcesEnum.chDataLiteral, Cat)
+                    chSeries.SetData(ChartDimensionsEnum.chDimThetaValues, ChartSpecialDataSourcesEnum.chDataLiteral, Cat)
+                    chSeries2.SetData(ChartDimensionsEnum.chDimThetaValues, ChartSpecialDataSourcesEnum.chDataLiteral, Cat)
 
-                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimRValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y2)
-                    chSeriesCollection2.SetData(ChartDimensionsEnum.chDimRValues, ChartSpecialDataSourcesEnum.chDataLiteral, YLabel)
+                    chSeries.SetData(ChartDimensionsEnum.chDimRValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y2)
+                    chSeries2.SetData(ChartDimensionsEnum.chDimRValues, ChartSpecialDataSourcesEnum.chDataLiteral, YLabel)
 
                 Case "Bubbl"
-                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimXValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y)
-                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimYValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y2) 'y values
-                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimBubbleValues, ChartSpecialDataSourcesEnum.chDataLiteral, YLabel)
+                    chSeries.SetData(ChartDimensionsEnum.chDimXValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y)
+                    chSeries.SetData(ChartDimensionsEnum.chDimYValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y2) 'y values
+                    chSeries.SetData(ChartDimensionsEnum.chDimBubbleValues, ChartSpecialDataSourcesEnum.chDataLiteral, YLabel)
                 Case "Stock"
-                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimCategories, ChartSpecialDataSourcesEnum.chDataLiteral, SubCat)
+                    chSeries.SetData(ChartDimensionsEnum.chDimCategories, ChartSpecialDataSourcesEnum.chDataLiteral, SubCat)
 
                     ' Only the exact text StockOHLC adds open values; other stock items get high,
                     ' low and close only.
                     If cboCharts.SelectedItem.Text = "StockOHLC" Then
-                        chSeriesCollection.SetData(ChartDimensionsEnum.chDimOpenValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y2)
+                        chSeries.SetData(ChartDimensionsEnum.chDimOpenValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y2)
                     End If
 
-                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimHighValues, ChartSpecialDataSourcesEnum.chDataLiteral, YLabel)
-                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimLowValues, ChartSpecialDataSourcesEnum.chDataLiteral, Category)
-                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimCloseValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y2Label)
+                    chSeries.SetData(ChartDimensionsEnum.chDimHighValues, ChartSpecialDataSourcesEnum.chDataLiteral, YLabel)
+                    chSeries.SetData(ChartDimensionsEnum.chDimLowValues, ChartSpecialDataSourcesEnum.chDataLiteral, Category)
+                    chSeries.SetData(ChartDimensionsEnum.chDimCloseValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y2Label)
                 Case "Combo"
-                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y")
-                    chSeriesCollection2.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y2")
-                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimCategories, ChartSpecialDataSourcesEnum.chDataLiteral, SubCat)
-                    chSeriesCollection2.SetData(ChartDimensionsEnum.chDimCategories, ChartSpecialDataSourcesEnum.chDataLiteral, SubCat)
+                    chSeries.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y")
+                    chSeries2.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y2")
+                    chSeries.SetData(ChartDimensionsEnum.chDimCategories, ChartSpecialDataSourcesEnum.chDataLiteral, SubCat)
+                    chSeries2.SetData(ChartDimensionsEnum.chDimCategories, ChartSpecialDataSourcesEnum.chDataLiteral, SubCat)
                     ' Each series gets its own type here, so the combo draws bars and a line
                     ' whatever chart type was set above.
-                    chSeriesCollection.Type = .Constants.chChartTypeBar3D
-                    chSeriesCollection2.Type = .Constants.chChartTypeLine3D
-                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y2)
-                    chSeriesCollection2.SetData(ChartDimensionsEnum.chDimValues, ChartSpecialDataSourcesEnum.chDataLiteral, YLabel)
+                    chSeries.Type = .Constants.chChartTypeBar3D
+                    chSeries2.Type = .Constants.chChartTypeLine3D
+                    chSeries.SetData(ChartDimensionsEnum.chDimValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y2)
+                    chSeries2.SetData(ChartDimensionsEnum.chDimValues, ChartSpecialDataSourcesEnum.chDataLiteral, YLabel)
                 Case Else
-                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y")
-                    chSeriesCollection2.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y2")
-                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimCategories, ChartSpecialDataSourcesEnum.chDataLiteral, SubCat)
-                    chSeriesCollection2.SetData(ChartDimensionsEnum.chDimCategories, ChartSpecialDataSourcesEnum.chDataLiteral, SubCat)
-                    chSeriesCollection.SetData(ChartDimensionsEnum.chDimValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y2)
-                    chSeriesCollection2.SetData(ChartDimensionsEnum.chDimValues, ChartSpecialDataSourcesEnum.chDataLiteral, YLabel)
+                    chSeries.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y")
+                    chSeries2.SetData(ChartDimensionsEnum.chDimSeriesNames, ChartSpecialDataSourcesEnum.chDataLiteral, "Y2")
+                    chSeries.SetData(ChartDimensionsEnum.chDimCategories, ChartSpecialDataSourcesEnum.chDataLiteral, SubCat)
+                    chSeries2.SetData(ChartDimensionsEnum.chDimCategories, ChartSpecialDataSourcesEnum.chDataLiteral, SubCat)
+                    chSeries.SetData(ChartDimensionsEnum.chDimValues, ChartSpecialDataSourcesEnum.chDataLiteral, Y2)
+                    chSeries2.SetData(ChartDimensionsEnum.chDimValues, ChartSpecialDataSourcesEnum.chDataLiteral, YLabel)
             End Select
 
             .Charts(0).HasLegend = True
